@@ -1,0 +1,6 @@
+''' <summary>
+''' Declares no members, only the implicit public parameterless constructor.
+''' </summary>
+Public Class MysqlDataDispose
+
+End Class
