@@ -716,11 +716,10 @@ Public Class Form1
                 Dim cy As Double = 0
                 Me.labdevanme.Text = selLine.Title
                 '显示数值
-                Dim val As Integer = ChartBar.Series(0).YScreenToValue(e.Y)
+                Dim val As Integer = selLine.YScreenToValue(e.Y)
                 Me.labval.Text = val.ToString
                 '显示日期
                 cy = ChartBar.Series(0).XScreenToValue(e.X)
-                Dim index As String = selLine.XValues.AsDateTime(e.X)
 
                 Dim timeStamp As New DateTimeOffset(New DateTime(1970, 1, 1), TimeSpan.Zero)
                 Dim dateTime As DateTime = DateTime.FromOADate(cy)
