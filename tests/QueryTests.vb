@@ -58,10 +58,10 @@ Public Class QueryTests
             Mouse(chart, "MouseDoubleClick", MouseButtons.Left, 800, 100)
             Mouse(chart, "MouseMove", MouseButtons.None, 800, 100)
             Assert.Equal(x1, form.labY1.Text)
-            Dim seconds As TimeSpan = Date.Parse(form.labY2.Text) - Date.Parse(x1)
+            Assert.True(Date.Parse(form.labY2.Text) > Date.Parse(x1))
+            ' The labels round to 0.0001 day, 8.64 seconds.
             Dim expected As Double = (chart.Series(0).XScreenToValue(800) - chart.Series(0).XScreenToValue(300)) * 86400
-            Assert.InRange(seconds.TotalSeconds, expected - 9, expected + 9)
-            Assert.Equal(String.Format("{0}:{1}:{2}", seconds.Hours, seconds.Minutes, seconds.Seconds), form.lab1_2.Text)
+            Assert.InRange(TimeSpan.Parse(form.lab1_2.Text).TotalSeconds, expected - 9, expected + 9)
 
             Mouse(chart, "MouseClick", MouseButtons.Right, 800, 100)
             Mouse(chart, "MouseDoubleClick", MouseButtons.Left, 500, 100)

@@ -85,6 +85,7 @@ Public Class Grid
     End Sub
 
     Public Sub SaveFile(path As String)
+        _view.EndEdit()
         Dim lines As New List(Of String)
         For Each viewRow As DataGridViewRow In _view.Rows
             lines.Add(String.Join(ControlChars.Tab, viewRow.Cells.Cast(Of DataGridViewCell).Select(Function(c) Convert.ToString(c.Value))))
@@ -124,6 +125,8 @@ Public Class Cell
 
     Public Property Text As String
         Get
+            ' A value still being typed counts, as when a toolbar button is clicked straight after.
+            If _cell.IsInEditMode Then _cell.DataGridView.EndEdit()
             Return Convert.ToString(_cell.Value)
         End Get
         Set(value As String)

@@ -33,6 +33,7 @@ Namespace Styles
         Public Sub Add(x As Double, y As Double)
             XValues.Add(x)
             YValues.Add(y)
+            Chart?.Invalidate()
         End Sub
 
         Public Sub Add(point As PointF)
