@@ -11,10 +11,6 @@ Namespace Styles
     Public Class ValueList
         Inherits List(Of Double)
         Public Property DateTime As Boolean
-
-        Public Function AsDateTime(index As Integer) As Date
-            Return Date.FromOADate(Me(index))
-        End Function
     End Class
 
     Public Class Series
