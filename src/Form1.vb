@@ -36,7 +36,7 @@ Public Class Form1
         Dim curLine As FastLine
         Dim keyVs As Dictionary(Of Long, Double)
         '日期
-        Dim timeStamp As New DateTimeOffset(New DateTime(1970, 1, 1, 0, 0, 0))
+        Dim timeStamp As New DateTimeOffset(New DateTime(1970, 1, 1, 0, 0, 0), TimeSpan.Zero)
         Dim pointTime As DateTime
         '逐秒补全每条折线的状态点
         For t As Long = starttime To stoptime
@@ -52,14 +52,14 @@ Public Class Form1
                     End If
                     curLine.Add(pointTime.ToOADate, keyVs(t))
                 Else
-                    ' Keys(0) is the first key the dictionary enumerates. Seconds before it take
-                    ' the opposite of its state: a first value of 1 fills with 0, a first value of
-                    ' 0 fills with 1, and anything else fills with 0.5.
-                    If t < keyVs.Keys(0) Then
-                        If keyVs.Values(0) = 1 Then
+                    ' Only the first second has no t - 1. Up to the device's earliest event the
+                    ' seconds take the opposite of its state: a first value of 1 fills with 0, a
+                    ' first value of 0 fills with 1, and anything else fills with 0.5.
+                    If Not keyVs.ContainsKey(t - 1) Then
+                        If keyVs(keyVs.Keys.Min()) = 1 Then
                             curLine.Add(pointTime.ToOADate, 0.0)
                             keyVs.Add(t, 0.0)
-                        ElseIf keyVs.Values(0) = 0 Then
+                        ElseIf keyVs(keyVs.Keys.Min()) = 0 Then
                             curLine.Add(pointTime.ToOADate, 1.0)
                             keyVs.Add(t, 1.0)
                         Else
@@ -67,8 +67,8 @@ Public Class Form1
                             keyVs.Add(t, 0.5)
                         End If
                     Else
-                        ' Carries the previous second's state forward. t - 1 is present because
-                        ' every earlier pass stores its second in keyVs.
+                        ' Carries the previous second's state forward, which every earlier pass
+                        ' stores in keyVs.
                         If keyVs(t - 1) = 1 Then
                             curLine.Add(pointTime.ToOADate, 1.0)
                             keyVs.Add(t, 1.0)
@@ -105,6 +105,7 @@ Public Class Form1
         Me.ChartBar.Axes.Bottom.Automatic = False
         Me.ChartBar.Axes.Bottom.Increment = 1 '增量
         Me.ChartBar.Axes.Bottom.Maximum = stoptime '最大值
+        Me.ChartBar.Axes.Bottom.Minimum = starttime '最小值
         Dim tCount As Integer = tCounta
         Me.ChartBar.Axes.Left.Maximum = tCount '最大值
         Me.ChartBar.Axes.Left.Minimum = 0 '最小值
@@ -281,17 +282,18 @@ Public Class Form1
             End If
         Catch ex As Exception
             MsgBox(String.Format("数据查询失败！！！{0}原因:{1}日期输入错误", vbCrLf, vbCrLf))
+            Exit Sub
         End Try
         ' Row 1 gives the lower time bound, row 2 the upper one, and every later row adds one
         ' device-name LIKE filter.
         For i As Integer = 1 To Grid_config.Rows - 1
             If i = 1 Then
-                ' DateTime subtraction ignores Kind, so the entered wall-clock time is counted
-                ' from the epoch as if it were UTC. TotalSeconds may carry a fraction, which goes
-                ' into the quoted literal unchanged.
-                selectstr = String.Format("{0}`timestamp`>='{1}' And ", selectstr, (starttime.Subtract(timeStamp)).TotalSeconds)
+                ' The entered time is local wall-clock time, turned into UTC before it is counted
+                ' from the epoch. TotalSeconds may carry a fraction, which goes into the quoted
+                ' literal unchanged.
+                selectstr = String.Format("{0}`timestamp`>='{1}' And ", selectstr, (starttime.ToUniversalTime().Subtract(timeStamp)).TotalSeconds)
             ElseIf i = 2 Then
-                selectstr = String.Format("{0}`timestamp`<='{1}' And ", selectstr, (stoptime.Subtract(timeStamp)).TotalSeconds)
+                selectstr = String.Format("{0}`timestamp`<='{1}' And ", selectstr, (stoptime.ToUniversalTime().Subtract(timeStamp)).TotalSeconds)
             Else
                 selectstrv = String.Format("{0}OR deviceName LIKE '%{1}%'{2}", selectstrv, MySqlHelper.EscapeString(Grid_config.Cell(i, 2).Text.Trim), vbCrLf)
             End If
@@ -300,6 +302,9 @@ Public Class Form1
             ' Drops the leading "OR" of the first filter, leaving a parenthesised OR chain.
             selectstrv = selectstrv.Remove(0, 2)
             selectstr = String.Format("{0}({1})   ORDER BY (`timemills`) DESC", selectstr, selectstrv.Trim)
+        Else
+            ' With no device rows every device in the time range is read.
+            selectstr = String.Format("{0}1 = 1   ORDER BY (`timemills`) DESC", selectstr)
         End If
 
         '返回数据
@@ -419,18 +424,20 @@ Public Class Form1
 
                 '保存数据
                 Dim keyVs As Dictionary(Of Long, Double)
-                ' Values(0) is "1", "0" or an empty string. Two millisecond keys that round to the
-                ' same second overwrite each other, and the later row in enumeration wins.
+                ' Values(0) is "1", "0" or an empty string, which is stored as 0.5. Two millisecond
+                ' keys that round to the same second overwrite each other, and the later row in
+                ' enumeration wins.
+                Dim eventvalue As Double = If(keyv.Value.Values(0) = "", 0.5, CDbl(keyv.Value.Values(0)))
                 If kkdic.ContainsKey(keyv.Value.Keys(0)) Then
                     keyVs = kkdic.Item(keyv.Value.Keys(0))
                     If keyVs.ContainsKey(timeStampltong) Then
-                        keyVs(timeStampltong) = CInt(keyv.Value.Values(0))
+                        keyVs(timeStampltong) = eventvalue
                     Else
-                        keyVs.Add(timeStampltong, keyv.Value.Values(0))
+                        keyVs.Add(timeStampltong, eventvalue)
                     End If
                 Else
                     keyVs = New Dictionary(Of Long, Double)
-                    keyVs.Add(timeStampltong, keyv.Value.Values(0))
+                    keyVs.Add(timeStampltong, eventvalue)
                     kkdic.Add(keyv.Value.Keys(0), keyVs)
                 End If
             Next
@@ -486,11 +493,11 @@ Public Class Form1
         '设置X最大最小值
         Me.ChartBar.Axes.Bottom.Automatic = False
         '日期
-        Dim timeStamp As New DateTimeOffset(New DateTime(1970, 1, 1, 0, 0, 0))
+        Dim timeStamp As New DateTimeOffset(New DateTime(1970, 1, 1, 0, 0, 0), TimeSpan.Zero)
         Dim dateTime As DateTime = timeStamp.AddSeconds(stoptime).LocalDateTime
         Me.ChartBar.Axes.Bottom.Maximum = dateTime.ToOADate
 
-        timeStamp = New DateTimeOffset(New DateTime(1970, 1, 1, 0, 0, 0))
+        timeStamp = New DateTimeOffset(New DateTime(1970, 1, 1, 0, 0, 0), TimeSpan.Zero)
         dateTime = timeStamp.AddSeconds(starttime).LocalDateTime
         Me.ChartBar.Axes.Bottom.Minimum = dateTime.ToOADate
 
@@ -522,13 +529,13 @@ Public Class Form1
             _axis(i).Title.Caption = kkdic.Keys(i)
             _axis(i).Title.Font.Brush.Color = Color.GhostWhite
             _axis(i).Title.Angle = 0
-            ' Color.FromArgb throws once i * 12 passes 255, that is from i = 22.
-            _axis(i).AxisPen.Color = Color.FromArgb(255, i * 12, 255 - i * 10, i * 6)
+            ' Each component wraps past 255, so from i = 22 on the colours repeat.
+            _axis(i).AxisPen.Color = Color.FromArgb(255, i * 12 Mod 256, 255 - i * 10 Mod 256, i * 6 Mod 256)
             _axis(i).OtherSide = True
             ' Each device gets its own 4% band of the chart height, stepped by 8%: the third type
-            ' (i = 2) spans 16% to 20%. From the 13th type on, the band starts past 100%.
-            _axis(i).StartPosition = iv * 8
-            _axis(i).EndPosition = _axis(i).StartPosition + 4
+            ' (i = 2) spans 16% to 20%. From 13 types on, step and band shrink to fit in 100%.
+            _axis(i).StartPosition = iv * Math.Min(8, 100 / kkdic.Count)
+            _axis(i).EndPosition = _axis(i).StartPosition + Math.Min(4, 50 / kkdic.Count)
             _axis(i).Automatic = False
             _axis(i).Minimum = 0
             _axis(i).Maximum = 1
@@ -614,21 +621,17 @@ Public Class Form1
 
         Select Case index
             Case 0
-                ' Formatting to four decimals and converting back rounds to 0.0001 day, about 8.64
-                ' seconds. The 8-hour shift below is fixed and does not follow the machine's time
-                ' zone.
-                dateTime1 = _curSor(index).XValue.ToString("#0.0000")
+                ' The chart's x values are local wall-clock times.
+                dateTime1 = _curSor(index).XValue
                 Dim timeStampltong As DateTime = DateTime.FromOADate(dateTime1)
-                timeStampltong = timeStampltong + TimeSpan.FromHours(8.0)
                 labY1.Text = timeStampltong.ToString("yyyy-MM-dd HH:mm:ss")
                 Dim time As New TimeSpan(timeStampltong.Ticks)
                 ' The tag holds seconds since DateTime.MinValue. Only the difference between the
                 ' two tags is used.
                 labY1.Tag = time.TotalSeconds
             Case 1
-                dateTime2 = _curSor(index).XValue.ToString("#0.0000")
+                dateTime2 = _curSor(index).XValue
                 Dim timeStampltong As DateTime = DateTime.FromOADate(dateTime2)
-                timeStampltong = timeStampltong + TimeSpan.FromHours(8.0)
                 labY2.Text = timeStampltong.ToString("yyyy-MM-dd HH:mm:ss")
                 Dim time As New TimeSpan(timeStampltong.Ticks)
                 labY2.Tag = time.TotalSeconds
@@ -723,8 +726,6 @@ Public Class Form1
 
                 Dim timeStamp As New DateTimeOffset(New DateTime(1970, 1, 1), TimeSpan.Zero)
                 Dim dateTime As DateTime = DateTime.FromOADate(cy)
-                ' Same fixed 8-hour shift as the cursor labels.
-                dateTime = dateTime + TimeSpan.FromHours(8.0)
                 Me.labDate.Text = dateTime.ToString("yyyy-MM-dd HH:mm:ss")
             End If
         Next

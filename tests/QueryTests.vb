@@ -14,13 +14,30 @@ Public Class QueryTests
             ' Newest event first; the device columns follow in the order the devices first appear.
             Assert.Equal({"test-dev-b", "test-dev-a"}, {table.Cell(0, 3).Text, table.Cell(0, 4).Text})
             Assert.Equal({(T0 + 150).ToString(), "1", ""}, {table.Cell(1, 2).Text, table.Cell(1, 3).Text, table.Cell(1, 4).Text})
-            Assert.Equal({T0.ToString(), "1"}, {table.Cell(4, 2).Text, table.Cell(4, 4).Text})
+            Assert.Equal({Time(T0), T0.ToString(), "1"}, {table.Cell(4, 1).Text, table.Cell(4, 2).Text, table.Cell(4, 4).Text})
 
             Assert.Equal(2, form.ChartBar.Axes.Custom.Count)
             Assert.Equal({"test-dev-b", "test-dev-a"}, form.ChartBar.Series.Select(Function(s) s.Title))
-            ' One point a second over the 151 seconds, and test-dev-b's repeated offline state at
-            ' T0 + 50 s once more.
-            Assert.Equal({152, 151}, form.ChartBar.Series.Select(Function(s) s.XValues.Count))
+            ' One point a second over the 151 seconds, from T0 in local time as in the table.
+            Assert.Equal({151, 151}, form.ChartBar.Series.Select(Function(s) s.XValues.Count))
+            Assert.Equal({Date.Parse(Time(T0)).ToOADate(), Date.Parse(Time(T0)).ToOADate()}, {form.ChartBar.Axes.Bottom.Minimum, form.ChartBar.Series(0).XValues(0)})
+            ' test-dev-b is online until its offline event at T0 + 50 s, then offline until T0 + 150 s.
+            Dim states As List(Of Double) = form.ChartBar.Series(0).YValues
+            Assert.Equal({1.0, 1.0, 0.0, 0.0, 1.0}, {states(0), states(49), states(50), states(149), states(150)})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub QueryWithoutDeviceRowsChartsEveryDeviceAndEvent()
+        Using form As Form1 = StartForm()
+            ' Twenty-six devices, the newest with an event that is neither online nor offline.
+            Store(form, Enumerable.Range(0, 26).Select(Function(i) (String.Format("test-dev-{0:00}", i), If(i = 25, "EV_RESTART", "EV_ONLINE"), i)).ToArray())
+            Assert.Empty(QueryRange(form))
+            Assert.Equal(27, form.Grid_Mysqldate.Rows)
+            Assert.Equal(26, form.ChartBar.Axes.Custom.Count)
+            Assert.InRange(form.ChartBar.Axes.Custom(25).EndPosition, 90, 100)
+            Assert.Equal("test-dev-25", form.ChartBar.Series(0).Title)
+            Assert.Equal(0.5, form.ChartBar.Series(0).YValues(25))
         End Using
     End Sub
 
@@ -50,6 +67,7 @@ Public Class QueryTests
             Mouse(chart, "MouseDoubleClick", MouseButtons.Left, 300, 100)
             Mouse(chart, "MouseMove", MouseButtons.None, 300, 100)
             Dim x1 As String = form.labY1.Text
+            Assert.InRange(Date.Parse(x1), Date.Parse(Time(T0)), Date.Parse(Time(T0 + 150)))
             Mouse(chart, "MouseClick", MouseButtons.Right, 300, 100)
             Mouse(chart, "MouseMove", MouseButtons.None, 800, 100)
             Assert.Equal(x1, form.labY1.Text)
@@ -59,9 +77,8 @@ Public Class QueryTests
             Mouse(chart, "MouseMove", MouseButtons.None, 800, 100)
             Assert.Equal(x1, form.labY1.Text)
             Assert.True(Date.Parse(form.labY2.Text) > Date.Parse(x1))
-            ' The labels round to 0.0001 day, 8.64 seconds.
             Dim expected As Double = (chart.Series(0).XScreenToValue(800) - chart.Series(0).XScreenToValue(300)) * 86400
-            Assert.InRange(TimeSpan.Parse(form.lab1_2.Text).TotalSeconds, expected - 9, expected + 9)
+            Assert.InRange(TimeSpan.Parse(form.lab1_2.Text).TotalSeconds, expected - 1, expected + 1)
 
             Mouse(chart, "MouseClick", MouseButtons.Right, 800, 100)
             Mouse(chart, "MouseDoubleClick", MouseButtons.Left, 500, 100)
@@ -82,7 +99,7 @@ Public Class QueryTests
             Mouse(chart, "MouseClick", MouseButtons.Left, x, y)
             Assert.Equal("test-dev-a", form.labdevanme.Text)
             Assert.Equal("1", form.labval.Text)
-            Assert.Equal(Date.FromOADate(line.XScreenToValue(x)).AddHours(8).ToString("yyyy-MM-dd HH:mm:ss"), form.labDate.Text)
+            Assert.Equal(Time(T0 + 30), form.labDate.Text)
         End Using
     End Sub
 
