@@ -47,11 +47,9 @@ Public Class QueryTests
             form.Grid_config.Cell(1, 2).Text = "not a time"
             Assert.Contains("日期输入错误", ClickClosingMessages(form.ToolStripButton4).First())
 
-            form.Grid_config.Cell(1, 2).Text = Time(T0 - 10)
-            form.Grid_config.Cell(2, 2).Text = Time(T0 + 200)
             form.ToolStripButton1.PerformClick()
             form.Grid_config.Cell(3, 2).Text = "no-such-device"
-            Assert.Contains("no-such-device", ClickClosingMessages(form.ToolStripButton4).First())
+            Assert.Contains("no-such-device", QueryRange(form).First())
 
             form.GdbConnString = "Server=127.0.0.1;Port=1;Database=mqqtmysql;Uid=app_user;Pwd=YOUR_PASSWORD;"
             Assert.Contains("Unable to connect", ClickClosingMessages(form.ToolStripButton4).Single())
