@@ -85,7 +85,7 @@ Public Class Form1
         Next
     End Sub
 
-    Public Sub initChartBar(tCounta As Integer, starttime As Double, stoptime As Double)
+    Public Sub initChartBar(tCount As Integer, starttime As Double, stoptime As Double)
         Me.ChartBar.Header.Text = ""
         Me.ChartBar.Header.Visible = True '显示 Chart 标题文字
 
@@ -106,7 +106,6 @@ Public Class Form1
         Me.ChartBar.Axes.Bottom.Increment = 1 '增量
         Me.ChartBar.Axes.Bottom.Maximum = stoptime '最大值
         Me.ChartBar.Axes.Bottom.Minimum = starttime '最小值
-        Dim tCount As Integer = tCounta
         Me.ChartBar.Axes.Left.Maximum = tCount '最大值
         Me.ChartBar.Axes.Left.Minimum = 0 '最小值
 
@@ -157,8 +156,6 @@ Public Class Form1
     End Sub
 
     Public Sub ksjfk()
-        Dim TeeChart As Steema.TeeChart.Chart = ChartBar.Chart
-
         Dim ff As New Steema.TeeChart.Styles.Line()
 
         ChartBar.Series.Add(ff)
@@ -176,7 +173,6 @@ Public Class Form1
         Dim ff As New Steema.TeeChart.Styles.Line()
 
         ChartBar.Series.Add(ff)
-        Dim dateTime5 As DateTime = New DateTime(2024, 1, 10, 2, 35, 30)
 
         Return ff
     End Function
@@ -497,7 +493,6 @@ Public Class Form1
         Dim dateTime As DateTime = timeStamp.AddSeconds(stoptime).LocalDateTime
         Me.ChartBar.Axes.Bottom.Maximum = dateTime.ToOADate
 
-        timeStamp = New DateTimeOffset(New DateTime(1970, 1, 1, 0, 0, 0), TimeSpan.Zero)
         dateTime = timeStamp.AddSeconds(starttime).LocalDateTime
         Me.ChartBar.Axes.Bottom.Minimum = dateTime.ToOADate
 
@@ -524,7 +519,6 @@ Public Class Form1
         '设置对数坐标 
         Me.ChartBar.Axes.Left.Logarithmic = True
         For i As Integer = 0 To kkdic.Count - 1
-            Dim iv As Integer = i
             _axis.Add(New Steema.TeeChart.Axis)
             _axis(i).Title.Caption = kkdic.Keys(i)
             _axis(i).Title.Font.Brush.Color = Color.GhostWhite
@@ -534,7 +528,7 @@ Public Class Form1
             _axis(i).OtherSide = True
             ' Each device gets its own 4% band of the chart height, stepped by 8%: the third type
             ' (i = 2) spans 16% to 20%. From 13 types on, step and band shrink to fit in 100%.
-            _axis(i).StartPosition = iv * Math.Min(8, 100 / kkdic.Count)
+            _axis(i).StartPosition = i * Math.Min(8, 100 / kkdic.Count)
             _axis(i).EndPosition = _axis(i).StartPosition + Math.Min(4, 50 / kkdic.Count)
             _axis(i).Automatic = False
             _axis(i).Minimum = 0
@@ -568,7 +562,6 @@ Public Class Form1
             ' band.
             _fastLine.Item(kkdic.Keys(i)).CustomVertAxis = _axis(i)
             _fastLine.Item(kkdic.Keys(i)).Stairs = True
-            Dim random As New Random()
             _fastLine.Item(kkdic.Keys(i)).LinePen.Color = Color.GhostWhite
             _fastLine.Item(kkdic.Keys(i)).LinePen.Width = 2
             _fastLine.Item(kkdic.Keys(i)).Legend.Visible = False
@@ -616,8 +609,6 @@ Public Class Form1
     Private Sub CursorChangeDataDisplay(index As Integer)
         Dim dateTime1 As Double = 0
         Dim dateTime2 As Double = 0
-        '日期
-        Dim timeStamp As New DateTimeOffset(New DateTime(1900, 1, 1), TimeSpan.Zero)
 
         Select Case index
             Case 0
@@ -724,7 +715,6 @@ Public Class Form1
                 '显示日期
                 cy = ChartBar.Series(0).XScreenToValue(e.X)
 
-                Dim timeStamp As New DateTimeOffset(New DateTime(1970, 1, 1), TimeSpan.Zero)
                 Dim dateTime As DateTime = DateTime.FromOADate(cy)
                 Me.labDate.Text = dateTime.ToString("yyyy-MM-dd HH:mm:ss")
             End If

@@ -29,7 +29,6 @@ Public Class TChart
     Public ReadOnly Property Aspect As New Aspect
     Public ReadOnly Property Walls As New Walls
     Public ReadOnly Property Panel As New ChartPanel
-    Public ReadOnly Property Chart As New Chart
     Public Property CurrentTheme As ThemeType
     Public Property AutoRepaint As Boolean = True
 
@@ -143,12 +142,6 @@ Public Class TChart
         Next
         MyBase.OnMouseClick(e)
     End Sub
-End Class
-
-''' <summary>
-''' Holds nothing: the chart's settings live on TChart itself.
-''' </summary>
-Public Class Chart
 End Class
 
 Public Class SeriesCollection
