@@ -10,7 +10,7 @@ Imports Steema.TeeChart.Tools
 Public Class Form1
     Public filepath As String
     Public GdbConnString As String
-    Public linglist As Dictionary(Of String, Steema.TeeChart.Styles.Line)
+    Public lineList As Dictionary(Of String, Steema.TeeChart.Styles.Line)
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         filepath = String.Format("{0}\config.flx", System.Windows.Forms.Application.StartupPath)
@@ -21,18 +21,18 @@ Public Class Form1
         ' Loaded after the defaults are built, so a saved file replaces them. With no file the two
         ' time rows stay empty.
         FileTo_Grid_config()
-        linglist = New Dictionary(Of String, Steema.TeeChart.Styles.Line)
+        lineList = New Dictionary(Of String, Steema.TeeChart.Styles.Line)
     End Sub
 
     ''' <summary>
     ''' Expands each device type's sparse event map into one point per second from starttime to
     ''' stoptime, so a day-long range gives 86,401 points per line. Every filled-in second is also
-    ''' stored back into the caller's inner dictionaries. Only those grow, because adding to kkdic
+    ''' stored back into the caller's inner dictionaries. Only those grow, because adding to deviceDic
     ''' itself inside the For Each would throw.
     ''' </summary>
-    Private Sub InitPieChart(kkdic As Dictionary(Of String, Dictionary(Of Long, Double)), starttime As Long, stoptime As Long)
+    Private Sub InitLineChart(deviceDic As Dictionary(Of String, Dictionary(Of Long, Double)), starttime As Long, stoptime As Long)
         ' Must run first, because the loop below looks up the lines it creates by device key.
-        InitTeeChart(kkdic, starttime, stoptime)
+        InitTeeChart(deviceDic, starttime, stoptime)
         Dim curLine As FastLine
         Dim keyVs As Dictionary(Of Long, Double)
         '日期
@@ -40,7 +40,7 @@ Public Class Form1
         Dim pointTime As DateTime
         '逐秒补全每条折线的状态点
         For t As Long = starttime To stoptime
-            For Each kv As KeyValuePair(Of String, Dictionary(Of Long, Double)) In kkdic
+            For Each kv As KeyValuePair(Of String, Dictionary(Of Long, Double)) In deviceDic
                 curLine = _fastLine(kv.Key)
                 keyVs = kv.Value
                 pointTime = timeStamp.AddSeconds(t).LocalDateTime
@@ -155,7 +155,7 @@ Public Class Form1
         Me.ChartBar.Axes.Bottom.Minimum = dateTime1.ToOADate
     End Sub
 
-    Public Sub ksjfk()
+    Public Sub AddSampleLine()
         Dim ff As New Steema.TeeChart.Styles.Line()
 
         ChartBar.Series.Add(ff)
@@ -306,7 +306,7 @@ Public Class Form1
         '返回数据
         Dim rowdic As New Dictionary(Of String, Dictionary(Of String, String))
 
-        Dim colounmdic As New Dictionary(Of String, String)
+        Dim columndic As New Dictionary(Of String, String)
 
         Try
             Using sqldbe As New DbExecutor(DbExecutor.DbTypeEnum.Mysql, GdbConnString)
@@ -319,9 +319,9 @@ Public Class Form1
                 Else
                     ' Stored under a fixed key that initGrid_Mysqldate requires and skips when
                     ' building rows.
-                    rowdic.Add("colounmdic", colounmdic)
+                    rowdic.Add("columndic", columndic)
                     For i As Integer = 0 To dtr.Rows.Count - 1
-                        Dim ccsdic As New Dictionary(Of String, String)
+                        Dim celldic As New Dictionary(Of String, String)
                         Dim eventvalue As String = String.Empty
                         ' Column positions follow the SELECT: 0 is the device name, 1 the event
                         ' name, 3 timemills. EV_ONLINE maps to 1, EV_OFFLINE to 0, and any other
@@ -333,14 +333,14 @@ Public Class Form1
                         End If
                         ' Records each device name once. Only the keys and their count are read
                         ' later.
-                        If Not colounmdic.ContainsKey(dtr.AsEnumerable()(i).Item(0).ToString().Trim) Then
-                            colounmdic.Add(dtr.AsEnumerable()(i).Item(0).ToString().Trim, i)
+                        If Not columndic.ContainsKey(dtr.AsEnumerable()(i).Item(0).ToString().Trim) Then
+                            columndic.Add(dtr.AsEnumerable()(i).Item(0).ToString().Trim, i)
                         End If
-                        ccsdic.Add(dtr.AsEnumerable()(i).Item(0).ToString().Trim, eventvalue)
+                        celldic.Add(dtr.AsEnumerable()(i).Item(0).ToString().Trim, eventvalue)
                         ' Rows are keyed by timemills, so a later row with the same value is only
                         ' logged and dropped. Each row dictionary holds exactly one device.
                         If Not rowdic.ContainsKey(dtr.AsEnumerable()(i).Item(3).ToString().Trim) Then
-                            rowdic.Add(dtr.AsEnumerable()(i).Item(3).ToString().Trim, ccsdic)
+                            rowdic.Add(dtr.AsEnumerable()(i).Item(3).ToString().Trim, celldic)
                         Else
                             Console.WriteLine(String.Format("重复字段:{0}", dtr.AsEnumerable()(i).Item(3).ToString().Trim))
                         End If
@@ -355,7 +355,7 @@ Public Class Form1
 
     Public Sub initGrid_Mysqldate(rowdic As Dictionary(Of String, Dictionary(Of String, String)))
         ' Input without the marker entry is rejected before the grid is cleared.
-        If IsNothing(rowdic) OrElse rowdic.Count = 0 OrElse Not rowdic.ContainsKey("colounmdic") Then
+        If IsNothing(rowdic) OrElse rowdic.Count = 0 OrElse Not rowdic.ContainsKey("columndic") Then
             MsgBox("数据加载失败！！数据为空或未检测到列信息。")
             Return
         End If
@@ -363,15 +363,15 @@ Public Class Form1
         Dim starttime As Long = 0
         Dim stoptime As Long = 0
 
-        Dim kkdic As New Dictionary(Of String, Dictionary(Of Long, Double))
-        Dim colounmdic As Dictionary(Of String, String) = rowdic("colounmdic")
+        Dim deviceDic As New Dictionary(Of String, Dictionary(Of Long, Double))
+        Dim columndic As Dictionary(Of String, String) = rowdic("columndic")
 
         With Me.Grid_Mysqldate
             .NewFile()
             .AutoRedraw = False
             ' Column 0 is the row number, 1 the local time text, 2 the seconds, and from 3 on
             ' there is one column per device name in first-seen order.
-            .Cols = colounmdic.Count + 3
+            .Cols = columndic.Count + 3
             .Rows = 1
             .DisplayRowNumber = True '显示行号
             .Cell(0, 0).Text = "序号"
@@ -382,8 +382,8 @@ Public Class Form1
             .Column(1).Width = 150
             .Column(1).Alignment = FlexCell.AlignmentEnum.CenterCenter
 
-            For i As Integer = 0 To colounmdic.Count - 1
-                .Cell(0, i + 3).Text = colounmdic.Keys(i)
+            For i As Integer = 0 To columndic.Count - 1
+                .Cell(0, i + 3).Text = columndic.Keys(i)
                 .Column(i + 3).Alignment = FlexCell.AlignmentEnum.CenterCenter
             Next
 
@@ -392,28 +392,28 @@ Public Class Form1
 
             For Each keyv As KeyValuePair(Of String, Dictionary(Of String, String)) In rowdic
                 ' Marker entry holding the device columns, not a timestamp row.
-                If keyv.Key.Equals("colounmdic") Then
+                If keyv.Key.Equals("columndic") Then
                     Continue For
                 End If
                 .AddItem("", True)
-                Dim timeStampltong As Long = Long.Parse(keyv.Key)
+                Dim timeStampLong As Long = Long.Parse(keyv.Key)
                 ' VB "/" divides as Double and storing into a Long rounds half to even, so 1500 ms
                 ' becomes 2 s and 2500 ms also becomes 2 s.
-                timeStampltong = timeStampltong / 1000
-                Dim dateTimelong As DateTime = (timeStamp + TimeSpan.FromSeconds(timeStampltong)).LocalDateTime
+                timeStampLong = timeStampLong / 1000
+                Dim dateTimelong As DateTime = (timeStamp + TimeSpan.FromSeconds(timeStampLong)).LocalDateTime
                 ' Zero means unset, so the first row always sets both bounds.
-                If starttime = 0 OrElse timeStampltong < starttime Then
-                    starttime = timeStampltong
+                If starttime = 0 OrElse timeStampLong < starttime Then
+                    starttime = timeStampLong
                 End If
-                If stoptime = 0 OrElse timeStampltong > stoptime Then
-                    stoptime = timeStampltong
+                If stoptime = 0 OrElse timeStampLong > stoptime Then
+                    stoptime = timeStampLong
                 End If
                 .Cell(.Rows - 1, 1).Text = dateTimelong.ToString("yyyy-MM-dd HH:mm:ss")
-                .Cell(.Rows - 1, 2).Text = timeStampltong.ToString
+                .Cell(.Rows - 1, 2).Text = timeStampLong.ToString
                 For Each ss As KeyValuePair(Of String, String) In keyv.Value
-                    For ccsi As Integer = 0 To colounmdic.Count - 1
-                        If .Cell(0, ccsi + 3).Text.Equals(ss.Key) Then
-                            .Cell(.Rows - 1, ccsi + 3).Text = ss.Value
+                    For coli As Integer = 0 To columndic.Count - 1
+                        If .Cell(0, coli + 3).Text.Equals(ss.Key) Then
+                            .Cell(.Rows - 1, coli + 3).Text = ss.Value
                         End If
                     Next
                 Next
@@ -424,30 +424,30 @@ Public Class Form1
                 ' keys that round to the same second overwrite each other, and the later row in
                 ' enumeration wins.
                 Dim eventvalue As Double = If(keyv.Value.Values(0) = "", 0.5, CDbl(keyv.Value.Values(0)))
-                If kkdic.ContainsKey(keyv.Value.Keys(0)) Then
-                    keyVs = kkdic.Item(keyv.Value.Keys(0))
-                    If keyVs.ContainsKey(timeStampltong) Then
-                        keyVs(timeStampltong) = eventvalue
+                If deviceDic.ContainsKey(keyv.Value.Keys(0)) Then
+                    keyVs = deviceDic.Item(keyv.Value.Keys(0))
+                    If keyVs.ContainsKey(timeStampLong) Then
+                        keyVs(timeStampLong) = eventvalue
                     Else
-                        keyVs.Add(timeStampltong, eventvalue)
+                        keyVs.Add(timeStampLong, eventvalue)
                     End If
                 Else
                     keyVs = New Dictionary(Of Long, Double)
-                    keyVs.Add(timeStampltong, eventvalue)
-                    kkdic.Add(keyv.Value.Keys(0), keyVs)
+                    keyVs.Add(timeStampLong, eventvalue)
+                    deviceDic.Add(keyv.Value.Keys(0), keyVs)
                 End If
             Next
         End With
         Me.Grid_Mysqldate.AutoRedraw = True
         Me.Grid_Mysqldate.Refresh()
-        InitPieChart(kkdic, starttime, stoptime)
+        InitLineChart(deviceDic, starttime, stoptime)
 
     End Sub
     Private _axis As List(Of Steema.TeeChart.Axis)
     Private _fastLine As Dictionary(Of String, FastLine)
 
     Private _curSor(1) As CursorTool
-    Private Sub InitTeeChart(kkdic As Dictionary(Of String, Dictionary(Of Long, Double)), starttime As Long, stoptime As Long)
+    Private Sub InitTeeChart(deviceDic As Dictionary(Of String, Dictionary(Of Long, Double)), starttime As Long, stoptime As Long)
         ' Repaint stays off while series, axes and tools are rebuilt, then one refresh draws the
         ' result.
         Me.ChartBar.AutoRepaint = False
@@ -457,9 +457,9 @@ Public Class Form1
         Me.ChartBar.Panning.Allow = ScrollModes.Vertical
 
         ' Axes must be built before the lines, since InitFastLine binds line i to _axis(i) by
-        ' position in kkdic.
-        InitCustomAxies(kkdic, starttime, stoptime)
-        InitFastLine(kkdic)
+        ' position in deviceDic.
+        InitCustomAxes(deviceDic, starttime, stoptime)
+        InitFastLine(deviceDic)
         InitCursor()
         Me.ChartBar.AutoRepaint = True
         Me.ChartBar.Refresh()
@@ -468,7 +468,7 @@ Public Class Form1
     ''' <summary>
     ''' 初始化坐标轴
     ''' </summary>
-    Private Sub InitCustomAxies(kkdic As Dictionary(Of String, Dictionary(Of Long, Double)), starttime As Long, stoptime As Long)
+    Private Sub InitCustomAxes(deviceDic As Dictionary(Of String, Dictionary(Of Long, Double)), starttime As Long, stoptime As Long)
 
         _axis.Clear()
         Me.ChartBar.Axes.Custom.Clear()
@@ -518,9 +518,9 @@ Public Class Form1
         Me.ChartBar.Axes.Left.Maximum = 1000
         '设置对数坐标 
         Me.ChartBar.Axes.Left.Logarithmic = True
-        For i As Integer = 0 To kkdic.Count - 1
+        For i As Integer = 0 To deviceDic.Count - 1
             _axis.Add(New Steema.TeeChart.Axis)
-            _axis(i).Title.Caption = kkdic.Keys(i)
+            _axis(i).Title.Caption = deviceDic.Keys(i)
             _axis(i).Title.Font.Brush.Color = Color.GhostWhite
             _axis(i).Title.Angle = 0
             ' Each component wraps past 255, so from i = 22 on the colours repeat.
@@ -528,8 +528,8 @@ Public Class Form1
             _axis(i).OtherSide = True
             ' Each device gets its own 4% band of the chart height, stepped by 8%: the third type
             ' (i = 2) spans 16% to 20%. From 13 types on, step and band shrink to fit in 100%.
-            _axis(i).StartPosition = i * Math.Min(8, 100 / kkdic.Count)
-            _axis(i).EndPosition = _axis(i).StartPosition + Math.Min(4, 50 / kkdic.Count)
+            _axis(i).StartPosition = i * Math.Min(8, 100 / deviceDic.Count)
+            _axis(i).EndPosition = _axis(i).StartPosition + Math.Min(4, 50 / deviceDic.Count)
             _axis(i).Automatic = False
             _axis(i).Minimum = 0
             _axis(i).Maximum = 1
@@ -544,27 +544,27 @@ Public Class Form1
     ''' <summary>
     ''' 初始化快速折线
     ''' </summary>
-    Private Sub InitFastLine(kkdic As Dictionary(Of String, Dictionary(Of Long, Double)))
+    Private Sub InitFastLine(deviceDic As Dictionary(Of String, Dictionary(Of Long, Double)))
         Me.ChartBar.Series.Clear()
         _fastLine.Clear()
-        For i As Integer = 0 To kkdic.Count - 1
-            _fastLine.Add(kkdic.Keys(i), New Steema.TeeChart.Styles.FastLine)
-            AddHandler _fastLine.Item(kkdic.Keys(i)).Click, AddressOf FastLine1_Click
-            _fastLine.Item(kkdic.Keys(i)).TreatNulls = TreatNullsStyle.DoNotPaint
+        For i As Integer = 0 To deviceDic.Count - 1
+            _fastLine.Add(deviceDic.Keys(i), New Steema.TeeChart.Styles.FastLine)
+            AddHandler _fastLine.Item(deviceDic.Keys(i)).Click, AddressOf FastLine1_Click
+            _fastLine.Item(deviceDic.Keys(i)).TreatNulls = TreatNullsStyle.DoNotPaint
             '注册折线到ChartBar
-            Me.ChartBar.Series.Add(_fastLine.Item(kkdic.Keys(i)))
-            _fastLine.Item(kkdic.Keys(i)).XValues.DateTime = True
+            Me.ChartBar.Series.Add(_fastLine.Item(deviceDic.Keys(i)))
+            _fastLine.Item(deviceDic.Keys(i)).XValues.DateTime = True
             ' The title is the device name, and FastLine1_Click matches on it to find the clicked
             ' line.
-            _fastLine.Item(kkdic.Keys(i)).Title = String.Format("{0}", kkdic.Keys(i))
-            _fastLine.Item(kkdic.Keys(i)).Transparency = 0
-            ' _axis and kkdic.Keys share one index order, which pairs each line with its device's
+            _fastLine.Item(deviceDic.Keys(i)).Title = String.Format("{0}", deviceDic.Keys(i))
+            _fastLine.Item(deviceDic.Keys(i)).Transparency = 0
+            ' _axis and deviceDic.Keys share one index order, which pairs each line with its device's
             ' band.
-            _fastLine.Item(kkdic.Keys(i)).CustomVertAxis = _axis(i)
-            _fastLine.Item(kkdic.Keys(i)).Stairs = True
-            _fastLine.Item(kkdic.Keys(i)).LinePen.Color = Color.GhostWhite
-            _fastLine.Item(kkdic.Keys(i)).LinePen.Width = 2
-            _fastLine.Item(kkdic.Keys(i)).Legend.Visible = False
+            _fastLine.Item(deviceDic.Keys(i)).CustomVertAxis = _axis(i)
+            _fastLine.Item(deviceDic.Keys(i)).Stairs = True
+            _fastLine.Item(deviceDic.Keys(i)).LinePen.Color = Color.GhostWhite
+            _fastLine.Item(deviceDic.Keys(i)).LinePen.Width = 2
+            _fastLine.Item(deviceDic.Keys(i)).Legend.Visible = False
         Next
     End Sub
     Private Sub InitCursor()
@@ -614,17 +614,17 @@ Public Class Form1
             Case 0
                 ' The chart's x values are local wall-clock times.
                 dateTime1 = _curSor(index).XValue
-                Dim timeStampltong As DateTime = DateTime.FromOADate(dateTime1)
-                labY1.Text = timeStampltong.ToString("yyyy-MM-dd HH:mm:ss")
-                Dim time As New TimeSpan(timeStampltong.Ticks)
+                Dim cursorTime As DateTime = DateTime.FromOADate(dateTime1)
+                labY1.Text = cursorTime.ToString("yyyy-MM-dd HH:mm:ss")
+                Dim time As New TimeSpan(cursorTime.Ticks)
                 ' The tag holds seconds since DateTime.MinValue. Only the difference between the
                 ' two tags is used.
                 labY1.Tag = time.TotalSeconds
             Case 1
                 dateTime2 = _curSor(index).XValue
-                Dim timeStampltong As DateTime = DateTime.FromOADate(dateTime2)
-                labY2.Text = timeStampltong.ToString("yyyy-MM-dd HH:mm:ss")
-                Dim time As New TimeSpan(timeStampltong.Ticks)
+                Dim cursorTime As DateTime = DateTime.FromOADate(dateTime2)
+                labY2.Text = cursorTime.ToString("yyyy-MM-dd HH:mm:ss")
+                Dim time As New TimeSpan(cursorTime.Ticks)
                 labY2.Tag = time.TotalSeconds
         End Select
 
